@@ -84,6 +84,7 @@ Public Class Verträge
       ' its own message box.
       If dr.Kündigungsdatum.Subtract(DateTime.Today) < Zeitraum And dr.Kündigungsdatum.Subtract(DateTime.Today).Days >= 0 Then
         MsgBox("Der Vertrag " & dr.Bezeichnung & " könnte am: " & dr.Kündigungsdatum & " gekündigt werden", MsgBoxStyle.Information)
+        Verträgeprüfen = True
       End If
     Next
   End Function
