@@ -44,8 +44,10 @@ Public Class Verträge
       x = i * 20 + 30
       xende = CInt(Enddatum.Subtract(Beginn).Days * Maßstab)
       y = x
-      g.DrawLine(GetStift(i), xstart + Offset.X, x + Offset.Y, xende + Offset.X, y + Offset.Y)
-      g.DrawString(Vertragsbezeichnung, New Font("Arial", 9.25, FontStyle.Bold, GraphicsUnit.Point), Brushes.Black, xstart + Offset.X, x - 8 + Offset.Y)
+      Using Stift As Pen = GetStift(i), Schrift As New Font("Arial", 9.25, FontStyle.Bold, GraphicsUnit.Point)
+        g.DrawLine(Stift, xstart + Offset.X, x + Offset.Y, xende + Offset.X, y + Offset.Y)
+        g.DrawString(Vertragsbezeichnung, Schrift, Brushes.Black, xstart + Offset.X, x - 8 + Offset.Y)
+      End Using
     Next
     Jahre = CInt(Ende.Subtract(Beginn).Days / 365)
     Dim Jahr As DateTime
@@ -57,7 +59,9 @@ Public Class Verträge
       xende = 20
       y = xstart
       g.DrawLine(Pens.Gray, xstart + Offset.X, x + Offset.Y, y + Offset.X, xende + Offset.Y)
-      g.DrawString(Year(Jahr), New Font("Arial", 7), Brushes.Black, xstart - 10 + Offset.X, x + Offset.Y)
+      Using Schrift As New Font("Arial", 7)
+        g.DrawString(Year(Jahr), Schrift, Brushes.Black, xstart - 10 + Offset.X, x + Offset.Y)
+      End Using
     Next
 
     xstart = CInt(DateTime.Today.Subtract(Beginn).Days * Maßstab)
@@ -65,7 +69,9 @@ Public Class Verträge
     tx = dvVerträge.Count * 20 + 17
     x = dvVerträge.Count * 20 + 30
     y = xstart
-    g.DrawLine(New Pen(Color.SeaGreen, 3), xstart + Offset.X, x + Offset.Y, y + Offset.X, tx + Offset.Y)
+    Using Stift As New Pen(Color.SeaGreen, 3)
+      g.DrawLine(Stift, xstart + Offset.X, x + Offset.Y, y + Offset.X, tx + Offset.Y)
+    End Using
   End Sub
 
   Private Function GetStift(ByVal Zähler As Integer) As Pen
