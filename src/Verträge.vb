@@ -76,12 +76,12 @@ Public Class Verträge
 
   Private Function GetStift(ByVal Zähler As Integer) As Pen
     ' The larger divisors are tested first, so index 0 and every multiple of 6 get LightBlue.
-    If Zähler Mod 6 = 0 Then Return New Pen(Color.LightBlue, 25)
-    If Zähler Mod 5 = 0 Then Return New Pen(Color.LightCoral, 25)
-    If Zähler Mod 4 = 0 Then Return New Pen(Color.LightYellow, 25)
-    If Zähler Mod 3 = 0 Then Return New Pen(Color.White, 25)
-    If Zähler Mod 2 = 0 Then Return New Pen(Color.LightCyan, 25)
-    Return New Pen(Color.Khaki, 25)
+    If Zähler Mod 6 = 0 Then Return New Pen(Color.LightBlue, Stiftbreite)
+    If Zähler Mod 5 = 0 Then Return New Pen(Color.LightCoral, Stiftbreite)
+    If Zähler Mod 4 = 0 Then Return New Pen(Color.LightYellow, Stiftbreite)
+    If Zähler Mod 3 = 0 Then Return New Pen(Color.White, Stiftbreite)
+    If Zähler Mod 2 = 0 Then Return New Pen(Color.LightCyan, Stiftbreite)
+    Return New Pen(Color.Khaki, Stiftbreite)
   End Function
   'Schleife durchgehen, ob irgendein Vertrag demnächst kundbar ist.
   Public Function Verträgeprüfen(ByVal Zeitraum As TimeSpan, ByRef dsverträge1 As dsVerträge) As Boolean
