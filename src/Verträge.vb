@@ -83,7 +83,7 @@ Public Class Verträge
     If Zähler Mod 2 = 0 Then Return New Pen(Color.LightCyan, Stiftbreite)
     Return New Pen(Color.Khaki, Stiftbreite)
   End Function
-  'Schleife durchgehen, ob irgendein Vertrag demnächst kundbar ist.
+  'Schleife durchgehen, ob irgendein Vertrag demnächst kündbar ist.
   Public Function Verträgeprüfen(ByVal Zeitraum As TimeSpan, ByRef dsverträge1 As dsVerträge) As Boolean
     For Each dr As dsVerträge.dtVerträgeRow In dsverträge1.dtVerträge.Rows
       ' Matches only dates from today up to, but not including, Zeitraum ahead; each match shows
