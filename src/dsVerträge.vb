@@ -35,10 +35,6 @@ Public Class dsVerträge
     Protected Overrides Function NewRowFromBuilder(ByVal builder As DataRowBuilder) As DataRow
       Return New dtVerträgeRow(builder)
     End Function
-
-    Protected Overrides Function GetRowType() As Type
-      Return GetType(dtVerträgeRow)
-    End Function
   End Class
 
   Public Class dtVerträgeRow
